@@ -1,16 +1,4 @@
 Module pdci43_mod
-#Region " Variables "
-
-    ''' <summary>
-    ''' An upper bound of 2048 gives 2049 bytes. ConvertAvrStringToEepData_pdci43 fills bytes 0–129.
-    ''' </summary>
-    Public dataArray(2048) As Byte
-    Public avrEepDataString As String
-    Public avrDataString As String
-    Public dataArraySize As UInt32
-
-#End Region
-
 #Region " Sub ConvertAvrEepDataToString_pdci43 "
     ''' <summary>
     ''' Builds the settings text from StringIn, which holds two characters per stored byte starting
