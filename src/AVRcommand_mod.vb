@@ -1,6 +1,6 @@
 ''' <summary>
-''' What the unit says of itself, and the helpers that both device modules use to read the unit's
-''' character image and the tagged settings text.
+''' The link to the unit and what the unit says of itself, and the helpers that both device modules
+''' use to read the unit's character image and the tagged settings text.
 ''' </summary>
 Module AVRcommand_mod
 
@@ -69,5 +69,95 @@ Module AVRcommand_mod
     Dim ending As Integer = text.IndexOfAny({" "c, ControlChars.Cr, ControlChars.Lf}, position)
     Return If(ending < 0, text.Length, ending) - position
   End Function
+
+
+  ''' <summary>
+  ''' Read button: asks the unit for its versions and its image, then converts and shows them through
+  ''' the module of the device that answered.
+  ''' </summary>
+  Public Sub ReadAvrEepData()
+    Try
+      Using link As StreamReader = AvrOpen()
+        AvrVersion(link)
+        avrEepDataString = AvrCommand(link, "R")
+      End Using
+      If AvrDeviceVerTxt = "PDCI-43" Then
+        avrDataString = ConvertAvrEepDataToString_pdci43(avrEepDataString)
+        ShowDataString_pdci43()
+      Else
+        avrDataString = ConvertAvrEepDataToString(avrEepDataString)
+        ShowDataString()
+      End If
+      Form1.Text = "DalveLin - " & AvrDeviceVerTxt & " boot " & AvrBootVer & " software " & AvrSoftwareVer & " data " & AvrDataVer
+    Catch ex As Exception
+      MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error!")
+    End Try
+  End Sub
+
+  ''' <summary>
+  ''' Write button: asks the unit which device it is, collects and packs the fields through that
+  ''' device's module, and sends dataArray(0 .. dataArraySize-1).
+  ''' </summary>
+  Public Sub WriteAvrEepData()
+    Try
+      Using link As StreamReader = AvrOpen()
+        AvrVersion(link)
+        If AvrDeviceVerTxt = "PDCI-43" Then
+          CollectData_pdci43()
+          ConvertAvrStringToEepData_pdci43(avrDataString)
+        Else
+          CollectData()
+          ConvertAvrStringToEepData(avrDataString)
+        End If
+        If AvrCommand(link, "W" & BitConverter.ToString(dataArray, 0, dataArraySize).Replace("-", "")) <> "OK" Then
+          Throw New IOException("The unit did not take the data.")
+        End If
+      End Using
+    Catch ex As Exception
+      MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error!")
+    End Try
+  End Sub
+
+  ''' <summary>
+  ''' Opens the port named in Form1's port box: host:port is a network serial server reached by TCP,
+  ''' any other name a serial port.
+  ''' </summary>
+  Private Function AvrOpen() As StreamReader
+    Dim port As String = Form1.PortBox.Text
+    Dim link As Stream
+    If port = "" Then Throw New ArgumentException("No port is given.")
+    If port.Contains(":") Then
+      Dim hostPort() As String = port.Split(":"c)
+      link = New TcpClient(hostPort(0), hostPort(1)).GetStream()
+    Else
+      Dim serial As New SerialPort(port)
+      serial.Open()
+      link = serial.BaseStream
+    End If
+    link.ReadTimeout = 3000
+    Return New StreamReader(link, Text.Encoding.ASCII)
+  End Function
+
+  ''' <summary>
+  ''' Sends one request line and returns the unit's answer line; each ends with CR LF.
+  ''' </summary>
+  Private Function AvrCommand(ByVal link As StreamReader, ByVal command As String) As String
+    Dim request() As Byte = Text.Encoding.ASCII.GetBytes(command & vbCrLf)
+    link.BaseStream.Write(request, 0, request.Length)
+    Dim answer As String = link.ReadLine()
+    If answer Is Nothing Then Throw New IOException("The unit closed the link.")
+    Return answer
+  End Function
+
+  ''' <summary>
+  ''' The version request: the answer "device;boot;software;data" fills the four version strings.
+  ''' </summary>
+  Private Sub AvrVersion(ByVal link As StreamReader)
+    Dim answer() As String = AvrCommand(link, "V").Split(";"c)
+    AvrDeviceVerTxt = answer(0)
+    AvrBootVer = answer(1)
+    AvrSoftwareVer = answer(2)
+    AvrDataVer = answer(3)
+  End Sub
 
 End Module

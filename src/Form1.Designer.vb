@@ -3,20 +3,20 @@ Partial Class Form1
   Inherits Form
 
   ' Every field that the device modules fill and collect, named as they name it.
-  Friend StaticAngle, RevLimit, DelayComp, PulsesPerRev, IgnMap, IgnMap1Points, IgnMap2Points, ShiftLight, ShiftKillTime As New NumericUpDown
-  Friend Advance, Advance1, Advance2, Advance3, Advance4, PowerJet1OnRpm, PowerJet1OffRpm, RevWithoutIgn, MinStartRpm As New NumericUpDown
-  Friend Ign1Tps1Angle1, Ign1Tps1Angle2, Ign1Tps1Angle3, Ign1Tps1Angle4, Ign1Tps1Angle5, Ign1Tps1Angle6, Ign1Tps1Angle7, Ign1Tps1Angle8, Ign1Tps1Angle9, Ign1Tps1Angle10, Ign1Tps1Angle11, Ign1Tps1Angle12 As New NumericUpDown
-  Friend Ign1Tps1Rpm1, Ign1Tps1Rpm2, Ign1Tps1Rpm3, Ign1Tps1Rpm4, Ign1Tps1Rpm5, Ign1Tps1Rpm6, Ign1Tps1Rpm7, Ign1Tps1Rpm8, Ign1Tps1Rpm9, Ign1Tps1Rpm10, Ign1Tps1Rpm11, Ign1Tps1Rpm12 As New NumericUpDown
-  Friend Ign2Tps1Angle1, Ign2Tps1Angle2, Ign2Tps1Angle3, Ign2Tps1Angle4, Ign2Tps1Angle5, Ign2Tps1Angle6, Ign2Tps1Angle7, Ign2Tps1Angle8, Ign2Tps1Angle9, Ign2Tps1Angle10, Ign2Tps1Angle11, Ign2Tps1Angle12 As New NumericUpDown
-  Friend Ign2Tps1Rpm1, Ign2Tps1Rpm2, Ign2Tps1Rpm3, Ign2Tps1Rpm4, Ign2Tps1Rpm5, Ign2Tps1Rpm6, Ign2Tps1Rpm7, Ign2Tps1Rpm8, Ign2Tps1Rpm9, Ign2Tps1Rpm10, Ign2Tps1Rpm11, Ign2Tps1Rpm12 As New NumericUpDown
-  Friend Ign1Tps2Angle1, Ign1Tps2Angle2, Ign1Tps2Angle3, Ign1Tps2Angle4, Ign1Tps2Angle5, Ign1Tps2Angle6, Ign1Tps2Angle7, Ign1Tps2Angle8, Ign1Tps2Angle9, Ign1Tps2Angle10, Ign1Tps2Angle11, Ign1Tps2Angle12 As New NumericUpDown
-  Friend Ign1Tps2Rpm1, Ign1Tps2Rpm2, Ign1Tps2Rpm3, Ign1Tps2Rpm4, Ign1Tps2Rpm5, Ign1Tps2Rpm6, Ign1Tps2Rpm7, Ign1Tps2Rpm8, Ign1Tps2Rpm9, Ign1Tps2Rpm10, Ign1Tps2Rpm11, Ign1Tps2Rpm12 As New NumericUpDown
-  Friend Ign2Tps2Angle1, Ign2Tps2Angle2, Ign2Tps2Angle3, Ign2Tps2Angle4, Ign2Tps2Angle5, Ign2Tps2Angle6, Ign2Tps2Angle7, Ign2Tps2Angle8, Ign2Tps2Angle9, Ign2Tps2Angle10, Ign2Tps2Angle11, Ign2Tps2Angle12 As New NumericUpDown
-  Friend Ign2Tps2Rpm1, Ign2Tps2Rpm2, Ign2Tps2Rpm3, Ign2Tps2Rpm4, Ign2Tps2Rpm5, Ign2Tps2Rpm6, Ign2Tps2Rpm7, Ign2Tps2Rpm8, Ign2Tps2Rpm9, Ign2Tps2Rpm10, Ign2Tps2Rpm11, Ign2Tps2Rpm12 As New NumericUpDown
-  Friend Ign1Tps3Angle1, Ign1Tps3Angle2, Ign1Tps3Angle3, Ign1Tps3Angle4, Ign1Tps3Angle5, Ign1Tps3Angle6, Ign1Tps3Angle7, Ign1Tps3Angle8, Ign1Tps3Angle9, Ign1Tps3Angle10, Ign1Tps3Angle11, Ign1Tps3Angle12 As New NumericUpDown
-  Friend Ign1Tps3Rpm1, Ign1Tps3Rpm2, Ign1Tps3Rpm3, Ign1Tps3Rpm4, Ign1Tps3Rpm5, Ign1Tps3Rpm6, Ign1Tps3Rpm7, Ign1Tps3Rpm8, Ign1Tps3Rpm9, Ign1Tps3Rpm10, Ign1Tps3Rpm11, Ign1Tps3Rpm12 As New NumericUpDown
-  Friend Ign2Tps3Angle1, Ign2Tps3Angle2, Ign2Tps3Angle3, Ign2Tps3Angle4, Ign2Tps3Angle5, Ign2Tps3Angle6, Ign2Tps3Angle7, Ign2Tps3Angle8, Ign2Tps3Angle9, Ign2Tps3Angle10, Ign2Tps3Angle11, Ign2Tps3Angle12 As New NumericUpDown
-  Friend Ign2Tps3Rpm1, Ign2Tps3Rpm2, Ign2Tps3Rpm3, Ign2Tps3Rpm4, Ign2Tps3Rpm5, Ign2Tps3Rpm6, Ign2Tps3Rpm7, Ign2Tps3Rpm8, Ign2Tps3Rpm9, Ign2Tps3Rpm10, Ign2Tps3Rpm11, Ign2Tps3Rpm12 As New NumericUpDown
+  Friend StaticAngle, RevLimit, DelayComp, PulsesPerRev, IgnMap, IgnMap1Points, IgnMap2Points, ShiftLight, ShiftKillTime As New NumberField
+  Friend Advance, Advance1, Advance2, Advance3, Advance4, PowerJet1OnRpm, PowerJet1OffRpm, RevWithoutIgn, MinStartRpm As New NumberField
+  Friend Ign1Tps1Angle1, Ign1Tps1Angle2, Ign1Tps1Angle3, Ign1Tps1Angle4, Ign1Tps1Angle5, Ign1Tps1Angle6, Ign1Tps1Angle7, Ign1Tps1Angle8, Ign1Tps1Angle9, Ign1Tps1Angle10, Ign1Tps1Angle11, Ign1Tps1Angle12 As New NumberField
+  Friend Ign1Tps1Rpm1, Ign1Tps1Rpm2, Ign1Tps1Rpm3, Ign1Tps1Rpm4, Ign1Tps1Rpm5, Ign1Tps1Rpm6, Ign1Tps1Rpm7, Ign1Tps1Rpm8, Ign1Tps1Rpm9, Ign1Tps1Rpm10, Ign1Tps1Rpm11, Ign1Tps1Rpm12 As New NumberField
+  Friend Ign2Tps1Angle1, Ign2Tps1Angle2, Ign2Tps1Angle3, Ign2Tps1Angle4, Ign2Tps1Angle5, Ign2Tps1Angle6, Ign2Tps1Angle7, Ign2Tps1Angle8, Ign2Tps1Angle9, Ign2Tps1Angle10, Ign2Tps1Angle11, Ign2Tps1Angle12 As New NumberField
+  Friend Ign2Tps1Rpm1, Ign2Tps1Rpm2, Ign2Tps1Rpm3, Ign2Tps1Rpm4, Ign2Tps1Rpm5, Ign2Tps1Rpm6, Ign2Tps1Rpm7, Ign2Tps1Rpm8, Ign2Tps1Rpm9, Ign2Tps1Rpm10, Ign2Tps1Rpm11, Ign2Tps1Rpm12 As New NumberField
+  Friend Ign1Tps2Angle1, Ign1Tps2Angle2, Ign1Tps2Angle3, Ign1Tps2Angle4, Ign1Tps2Angle5, Ign1Tps2Angle6, Ign1Tps2Angle7, Ign1Tps2Angle8, Ign1Tps2Angle9, Ign1Tps2Angle10, Ign1Tps2Angle11, Ign1Tps2Angle12 As New NumberField
+  Friend Ign1Tps2Rpm1, Ign1Tps2Rpm2, Ign1Tps2Rpm3, Ign1Tps2Rpm4, Ign1Tps2Rpm5, Ign1Tps2Rpm6, Ign1Tps2Rpm7, Ign1Tps2Rpm8, Ign1Tps2Rpm9, Ign1Tps2Rpm10, Ign1Tps2Rpm11, Ign1Tps2Rpm12 As New NumberField
+  Friend Ign2Tps2Angle1, Ign2Tps2Angle2, Ign2Tps2Angle3, Ign2Tps2Angle4, Ign2Tps2Angle5, Ign2Tps2Angle6, Ign2Tps2Angle7, Ign2Tps2Angle8, Ign2Tps2Angle9, Ign2Tps2Angle10, Ign2Tps2Angle11, Ign2Tps2Angle12 As New NumberField
+  Friend Ign2Tps2Rpm1, Ign2Tps2Rpm2, Ign2Tps2Rpm3, Ign2Tps2Rpm4, Ign2Tps2Rpm5, Ign2Tps2Rpm6, Ign2Tps2Rpm7, Ign2Tps2Rpm8, Ign2Tps2Rpm9, Ign2Tps2Rpm10, Ign2Tps2Rpm11, Ign2Tps2Rpm12 As New NumberField
+  Friend Ign1Tps3Angle1, Ign1Tps3Angle2, Ign1Tps3Angle3, Ign1Tps3Angle4, Ign1Tps3Angle5, Ign1Tps3Angle6, Ign1Tps3Angle7, Ign1Tps3Angle8, Ign1Tps3Angle9, Ign1Tps3Angle10, Ign1Tps3Angle11, Ign1Tps3Angle12 As New NumberField
+  Friend Ign1Tps3Rpm1, Ign1Tps3Rpm2, Ign1Tps3Rpm3, Ign1Tps3Rpm4, Ign1Tps3Rpm5, Ign1Tps3Rpm6, Ign1Tps3Rpm7, Ign1Tps3Rpm8, Ign1Tps3Rpm9, Ign1Tps3Rpm10, Ign1Tps3Rpm11, Ign1Tps3Rpm12 As New NumberField
+  Friend Ign2Tps3Angle1, Ign2Tps3Angle2, Ign2Tps3Angle3, Ign2Tps3Angle4, Ign2Tps3Angle5, Ign2Tps3Angle6, Ign2Tps3Angle7, Ign2Tps3Angle8, Ign2Tps3Angle9, Ign2Tps3Angle10, Ign2Tps3Angle11, Ign2Tps3Angle12 As New NumberField
+  Friend Ign2Tps3Rpm1, Ign2Tps3Rpm2, Ign2Tps3Rpm3, Ign2Tps3Rpm4, Ign2Tps3Rpm5, Ign2Tps3Rpm6, Ign2Tps3Rpm7, Ign2Tps3Rpm8, Ign2Tps3Rpm9, Ign2Tps3Rpm10, Ign2Tps3Rpm11, Ign2Tps3Rpm12 As New NumberField
   Friend SmartShift, IgnMapSw, HighLevelStop As New CheckBox
   Friend PortBox As New ComboBox
   Friend WithEvents ReadButton, WriteButton As New Button

@@ -1,5 +1,13 @@
 Public Class Form1
 
+  Private Sub ReadButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ReadButton.Click
+    ReadAvrEepData()
+  End Sub
+
+  Private Sub WriteButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles WriteButton.Click
+    WriteAvrEepData()
+  End Sub
+
   ''' <summary>
   ''' Lays out one row of a page: the setting's label, then its fields side by side. Each
   ''' NumericUpDown takes every value the setting's stored form can hold; a step below 1 shows one
@@ -21,5 +29,25 @@ Public Class Form1
       page.Controls.Add(fields(i))
     Next
   End Sub
+
+End Class
+
+''' <summary>
+''' A NumericUpDown whose Text, as the device modules set it, always counts as an edit and so
+''' reaches Value, as on .NET Framework. Mono's leaves ChangingText set where its own last text was
+''' unchanged, and then takes the next text without parsing it, so Value would keep the old number.
+''' </summary>
+Friend Class NumberField
+  Inherits NumericUpDown
+
+  Public Overrides Property Text As String
+    Get
+      Return MyBase.Text
+    End Get
+    Set(ByVal value As String)
+      ChangingText = False
+      MyBase.Text = value
+    End Set
+  End Property
 
 End Class
