@@ -265,8 +265,8 @@ Module pdci232_mod
     tmpString = tmpString & "19: " & value & " <advance 2>" & vbNewLine
 
     'Powerjet
-    Ign1TpsAngle1 = ConvertStrToSignedDec(StringIn.Substring(464, 2)) * 100
-    Ign1TpsAngle2 = ConvertStrToSignedDec(StringIn.Substring(466, 2)) * 100
+    Ign1TpsAngle1 = ConvertStrToDec(StringIn.Substring(464, 2)) * 100
+    Ign1TpsAngle2 = ConvertStrToDec(StringIn.Substring(466, 2)) * 100
     tmpString = tmpString & "1a: " & Ign1TpsAngle1 & " " & Ign1TpsAngle2 & " <power jet>" & vbNewLine
 
     Return tmpString
