@@ -70,7 +70,6 @@ Module AVRcommand_mod
     Return If(ending < 0, text.Length, ending) - position
   End Function
 
-
   ''' <summary>
   ''' Read button: asks the unit for its versions and its image, then converts and shows them through
   ''' the module of the device that answered.
