@@ -29,6 +29,7 @@ Public Class UnitLinkTests
     image(226) = 9 ' map 2 points
     image(229) = 1 ' smart shift
     image(231) = 241 ' advance -1.5
+    image(234) = 130 : image(235) = 129 ' power jet on 13000, off 12900
     ReadAvrEepData()
     Assert.Equal(-2.5D, form.StaticAngle.Value)
     Assert.Equal(12000D, form.RevLimit.Value)
@@ -38,6 +39,8 @@ Public Class UnitLinkTests
     Assert.Equal(9D, form.IgnMap2Points.Value)
     Assert.True(form.SmartShift.Checked)
     Assert.Equal(-1.5D, form.Advance.Value)
+    Assert.Equal(13000D, form.PowerJet1OnRpm.Value)
+    Assert.Equal(12900D, form.PowerJet1OffRpm.Value)
     Assert.Contains("PDCI-232", form.Text)
     Assert.Contains("0103", form.Text)
   End Sub
