@@ -25,7 +25,7 @@ Module pdci43_mod
 
 
         ' Entries 01–04 come from the version fields, not from StringIn.
-        returnString = ("00: " & vbCrLf)
+        returnString = "00: " & vbCrLf
         returnString = returnString + "01: " + AVRcommand_mod.AvrDeviceVerTxt + " <device ver>" + vbCrLf
         returnString = returnString + "02: " + AVRcommand_mod.AvrBootVer + " <boot ver>" + vbCrLf
         returnString = returnString + "03: " + AVRcommand_mod.AvrSoftwareVer + " <software ver>" + vbCrLf
@@ -37,10 +37,10 @@ Module pdci43_mod
         returnString = returnString + "05: " + st & " <static angle>" + vbCrLf
 
         ' Stored in hundreds of rpm, so 65 reads 6500. The write side divides by 100 again.
-        st = (ConvertStrToDec(StringIn.Substring(4, 2))) * 100
+        st = ConvertStrToDec(StringIn.Substring(4, 2)) * 100
         returnString = returnString + "06: " + st & " <rev limit>" + vbCrLf
 
-        st = ConvertStrToDec(StringIn.Substring((6), 2))
+        st = ConvertStrToDec(StringIn.Substring(6, 2))
         returnString = returnString + "07: " + st & " <delay comp>" + vbCrLf
 
         st = ConvertStrToDec(StringIn.Substring(8, 2))
@@ -446,13 +446,12 @@ Module pdci43_mod
         r1 = Form1.IgnMap2Points.Value
         DalveLin.avrDataString = DalveLin.avrDataString & "0e: " & st & " " & r1 & " " & "<nr ign points>" & vbCrLf
 
-        st = 0 * 100
-        st = (Form1.ShiftLight.Value) & " <shift light>" & vbCrLf
+        st = Form1.ShiftLight.Value & " <shift light>" & vbCrLf
         DalveLin.avrDataString = DalveLin.avrDataString & "0f: " & st
 
         st = 0
         ' Check boxes are written as 0 or 1. The write side stores them with CByte.
-        If (Form1.IgnMapSw.Checked) Then : st = 1 : End If
+        If Form1.IgnMapSw.Checked Then st = 1
         DalveLin.avrDataString = DalveLin.avrDataString & "10: " & st & " " & "<ign sw>" & vbCrLf
 
         st = (Form1.Advance.Value * 10 / 10) & " <advance>" & vbCrLf
@@ -471,13 +470,13 @@ Module pdci43_mod
         DalveLin.avrDataString = DalveLin.avrDataString & "15: " & st
 
         st = 0
-        If (Form1.HighLevelStop.Checked) Then : st = 1 : End If
+        If Form1.HighLevelStop.Checked Then st = 1
         DalveLin.avrDataString = DalveLin.avrDataString & "16: " & st & " " & "<stop sw mode>" & vbCrLf
 
-        st = (Form1.RevWithoutIgn.Value) & " <revs without ignition>" & vbCrLf
+        st = Form1.RevWithoutIgn.Value & " <revs without ignition>" & vbCrLf
         DalveLin.avrDataString = DalveLin.avrDataString & "17: " & st
 
-        st = (Form1.MinStartRpm.Value) & " <minimum starting rpm>" & vbCrLf
+        st = Form1.MinStartRpm.Value & " <minimum starting rpm>" & vbCrLf
         DalveLin.avrDataString = DalveLin.avrDataString & "18: " & st
     End Sub
 #End Region
