@@ -1,5 +1,5 @@
 ''' <summary>
-''' The jobs as the Read and Write buttons run them, against the unit's stand-in on a free port.
+''' Read and Write as their buttons run them, against the unit's stand-in on a free port.
 ''' </summary>
 Public Class UnitLinkTests
 
